@@ -190,6 +190,7 @@ Public Class Form1
                             ' through Invoke.
                             Label_recieve_setup.Invoke(pstr, buf_read)
                         End If
+                        buf_read = ""
 
                     Case Else
                         buf_read = buf_read + buf_char
