@@ -39,6 +39,7 @@ Public Class Form1
     End Sub
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
+        If SerialPort1.IsOpen Then SerialPort1.Close()
         SerialPort1.PortName = CStr(ListBox1.SelectedItem)
         Try
             SerialPort1.Open()
@@ -165,6 +166,7 @@ Public Class Form1
             Do While len > 0 And SerialPort1.IsOpen
                 Dim buf_char As Char
                 buf_char = Chr(SerialPort1.ReadByte)
+                len = len - 1
 
 
                 Select Case (buf_char)
@@ -178,9 +180,14 @@ Public Class Form1
                         buf_read_index = 0
                         ' A received line is 18 checked chars, one separator, then four hex CRC
                         ' digits at 19 to 22.
-                        check_sum = CUShort(crc16(CUShort(&HFFFF), buf_read, 18))
-                        check_sum_buf = CStr(buf_read(19)) + CStr(buf_read(20)) + CStr(buf_read(21)) + CStr(buf_read(22))
-                        check_val = Convert.ToUInt16(check_sum_buf, 16)
+                        Try
+                            check_sum = CUShort(crc16(CUShort(&HFFFF), buf_read, 18))
+                            check_sum_buf = CStr(buf_read(19)) + CStr(buf_read(20)) + CStr(buf_read(21)) + CStr(buf_read(22))
+                            check_val = Convert.ToUInt16(check_sum_buf, 16)
+                        Catch
+                            ' A shorter line, or one whose CRC digits are not hex, is a mismatch too.
+                            check_val = CUShort(Not check_sum)
+                        End Try
                         ' On a mismatch only a warning is shown, and lines not starting with R are
                         ' ignored.
                         If check_sum <> check_val Then

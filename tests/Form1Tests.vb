@@ -30,11 +30,12 @@ Public Class Form1Tests
     End Sub
 
     ' Opens the clock's end of the cable and picks the program's end in the list, as a user does.
-    Private Sub Connect()
+    Private Sub Connect(Optional picker As Form1 = Nothing)
         Clock = New SerialPort(Environment.GetEnvironmentVariable("VFD_CLOCK_END")) With {.NewLine = vbLf, .ReadTimeout = 5000}
         Clock.Open()
         Clock.DiscardInBuffer()
-        Form.ListBox1.SelectedItem = Environment.GetEnvironmentVariable("VFD_PORT")
+        If picker Is Nothing Then picker = Form
+        picker.ListBox1.SelectedItem = Environment.GetEnvironmentVariable("VFD_PORT")
         Assert.Equal("$#?", Clock.ReadLine())
     End Sub
 
@@ -78,6 +79,10 @@ Public Class Form1Tests
         For Each control As Control In {Form.Button_alarm, Form.Button_down, Form.Button_up, Form.DateTimePicker1, Form.RadioButton_OFF, Form.RadioButton_ON}
             Assert.True(control.Enabled, control.Name)
         Next
+        ' Picking another entry while the port is open moves to it; here it is the same port again.
+        Form.ListBox1.Items.Add(Environment.GetEnvironmentVariable("VFD_PORT"))
+        Form.ListBox1.SelectedIndex = Form.ListBox1.Items.Count - 1
+        Assert.Equal("$#?", Clock.ReadLine())
     End Sub
 
     <Fact>
@@ -157,14 +162,34 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub ReceiveHandlerReturnsOnceTheWaitingBytesAreRead()
+        ' A form that is not shown is not one the pump watches, so the test raises DataReceived itself.
+        Dim unshown As New Form1()
+        unshown.ListBox1.Items.Add(Environment.GetEnvironmentVariable("VFD_PORT"))
+        Try
+            Connect(unshown)
+            Clock.Write("X  ,  ,21:15,D,+12 750D" & vbCrLf)
+            PumpUntil(Function() unshown.SerialPort1.BytesToRead = 25)
+            Assert.True(Task.Run(Sub() DataReceivedPump.Raise(unshown.SerialPort1)).Wait(2000))
+        Finally
+            unshown.SerialPort1.Close()
+            unshown.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BadCrcWarnsAndChangesNothing()
         Connect()
-        Dim warning = CloseMessageBox()
-        Clock.Write("R  ,  ,21:15,D,+12 739E" & vbCrLf)
-        PumpUntil(Function() warning.IsCompleted)
-        Assert.Equal("ERROR", warning.Result)
-        Assert.Equal("_", Form.Label_recieve_setup.Text)
-        Assert.Equal("0", Form.TextBox_cal.Text)
+        ' A wrong CRC, a line cut short, and CRC digits that are not hex.
+        For Each line In {"R  ,  ,21:15,D,+12 739E", "R  ,  ,21:15", "R  ,  ,21:15,D,+12 73G9"}
+            Dim warning = CloseMessageBox()
+            Clock.Write(line & vbCrLf)
+            PumpUntil(Function() warning.IsCompleted)
+            Assert.Equal("ERROR", warning.Result)
+            Assert.Equal("_", Form.Label_recieve_setup.Text)
+            Assert.Equal("0", Form.TextBox_cal.Text)
+        Next
+        ClockSends("R  ,  ,21:15,D,+12 739D")
     End Sub
 
     <Fact>

@@ -42,7 +42,7 @@ Public Class DataReceivedPump
         Return ports
     End Function
 
-    Private Shared Sub Raise(port As SerialPort)
+    Friend Shared Sub Raise(port As SerialPort)
         Dim args = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs),
             BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {SerialData.Chars}, Nothing)
         Try
