@@ -86,7 +86,7 @@ Public Class Form1
 
         ' The message is exactly 20 chars while the value stays within ±99, e.g. "$#C  ,
         ' ,07:00,E,+05", so the CRC covers all of it.
-        check_sum = CUShort(crc16(CUShort(&HFFFF), Label_send_setup.Text, 20))
+        check_sum = crc16(&HFFFF, Label_send_setup.Text, 20)
         Label_send_setup.Text = Label_send_setup.Text + " " + check_sum.ToString("X4")
 
 
@@ -119,19 +119,19 @@ Public Class Form1
     ''' Reflected CRC-16 with polynomial 8408 over the first len chars of str, which must hold at
     ''' least that many. Callers pass FFFF, so the register starts at 0 and the result is inverted.
     ''' </summary>
-    Private Function crc16(ByVal crc As UShort, ByRef str As String, ByVal len As Integer)
-        crc = CUShort(Not crc)
+    Private Function crc16(ByVal crc As UShort, ByRef str As String, ByVal len As Integer) As UShort
+        crc = Not crc
         For i As Integer = 0 To len - 1
             crc = crc Xor Convert.ToUInt16(str(i))
             For j As Integer = 0 To 7
                 If crc And &H1 Then
-                    crc = CUShort(crc >> 1) Xor &H8408US
+                    crc = (crc >> 1) Xor &H8408US
                 Else
                     crc = crc >> 1
                 End If
             Next
         Next
-        Return CUShort(Not crc)
+        Return Not crc
     End Function
     Delegate Sub setupDelegate(ByVal str As String)
     Private Sub VFDclocksetup(ByVal str As String)
@@ -181,12 +181,12 @@ Public Class Form1
                         ' A received line is 18 checked chars, one separator, then four hex CRC
                         ' digits at 19 to 22.
                         Try
-                            check_sum = CUShort(crc16(CUShort(&HFFFF), buf_read, 18))
+                            check_sum = crc16(&HFFFF, buf_read, 18)
                             check_sum_buf = CStr(buf_read(19)) + CStr(buf_read(20)) + CStr(buf_read(21)) + CStr(buf_read(22))
                             check_val = Convert.ToUInt16(check_sum_buf, 16)
                         Catch
                             ' A shorter line, or one whose CRC digits are not hex, is a mismatch too.
-                            check_val = CUShort(Not check_sum)
+                            check_val = Not check_sum
                         End Try
                         ' On a mismatch only a warning is shown, and lines not starting with R are
                         ' ignored.
