@@ -139,8 +139,8 @@ Public Class Form1
         ' Only the HH:mm at chars 7 to 11 matters, and 2000/1/1 just carries it.
         DateTimePicker1.Value = CDate("2000/1/1 " + str(7) + str(8) + str(9) + str(10) + str(11))
 
-        ' Default_on_time is used here as the index 13, where the clock sends E or D.
-        If str(Default_on_time) = "E" Then
+        ' Char 13 is where the clock sends E or D.
+        If str(13) = "E" Then
             RadioButton_ON.Checked = True
             RadioButton_OFF.Checked = False
         Else
